@@ -365,7 +365,7 @@ Public Class Form1
                 Dim aFolder As String = watchGroup.GroupsInWatch(selectedGroup).foldersInGroup(selectedFolder).folderPath
                 ' The model entry is removed before the list box item, and both use the list box
                 ' index.
-                watchGroup.GroupsInWatch(selectedGroup).foldersInGroup.Remove(selectedFolder)
+                watchGroup.GroupsInWatch(selectedGroup).foldersInGroup.RemoveAt(selectedFolder)
                 Me.listbxFolders.Items.RemoveAt(selectedFolder)
 
                 '-- Call save code
@@ -479,7 +479,7 @@ Public Class Form1
 
                 ' 1.1.0.8 Start
                 '-- Remove item with business logic
-                watchGroup.GroupsInWatch(selectedGroup).emailAddresses.Remove(selectedAddress)
+                watchGroup.GroupsInWatch(selectedGroup).emailAddresses.RemoveAt(selectedAddress)
 
 
                 ' 1.1.0.8 End
@@ -1142,7 +1142,7 @@ Public Class Form1
     ''' KeyPreview is on, so Esc closes the form even when a child control has focus.
     ''' </summary>
     Private Sub Form1_Keypress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
-        If e.KeyChar = ControlChars.Esc Then
+        If e.KeyChar = ChrW(Keys.Escape) Then
             Me.Close()
             Me.Dispose()
         End If

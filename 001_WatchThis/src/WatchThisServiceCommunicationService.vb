@@ -45,7 +45,7 @@ Public Class WatchThisServiceCommunicationService
     ''' Returns True only when previews are enabled, at least one group exists and the user clicks
     ''' OK. Disabled, empty, cancelled or failing all return False.
     ''' </summary>
-    Public Function previewEmails() As Boolean Implements WatchThisSharedInterface.CommunicationService.showPreview
+    Public Function previewEmails() As Boolean Implements WatchThisSharedInterface.CommunicationService.previewEmails
 
         Try
             ' Groups are reloaded on every call rather than reusing the field's earlier contents.

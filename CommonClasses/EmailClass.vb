@@ -1,0 +1,7 @@
+Namespace CommonClasses
+
+    Public Class EmailClass
+        Public email As String
+    End Class
+
+End Namespace
