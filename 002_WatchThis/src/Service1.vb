@@ -552,6 +552,8 @@ Public Class Service1
                                     htmlBody.LinkedResources.Add(companyLogo)
 
                                     message.AlternateViews.Add(htmlBody)
+                                    ' An empty body, not none, makes Mono send the logo with the view.
+                                    message.Body = String.Empty
 
                                     Dim smtp As New System.Net.Mail.SmtpClient
                                     Dim msgObj As Object = message
@@ -569,6 +571,7 @@ Public Class Service1
                                     ' isMailSent and a return of 0 mean queued, not delivered.
                                     ' Each message gets its own SmtpClient, because one client
                                     ' cannot start a second SendAsync while busy.
+                                    AddHandler smtp.SendCompleted, AddressOf SmtpClient_OnCompleted
                                     smtp.SendAsync(message, msgObj)
                                     isMailSent = True
 
@@ -715,6 +718,8 @@ Public Class Service1
                                     htmlBody.LinkedResources.Add(companyLogo)
 
                                     message.AlternateViews.Add(htmlBody)
+                                    ' An empty body, not none, makes Mono send the logo with the view.
+                                    message.Body = String.Empty
 
                                     Dim smtp As New System.Net.Mail.SmtpClient
                                     Dim msgObj As Object = message
@@ -727,6 +732,7 @@ Public Class Service1
                                     smtp.Host = watchGroup.server
                                     smtp.Port = watchGroup.port
 
+                                    AddHandler smtp.SendCompleted, AddressOf SmtpClient_OnCompleted
                                     smtp.SendAsync(message, msgObj)
                                     isMailSent = True
 

@@ -42,17 +42,28 @@ Public Module ServiceControlManager
     End Function
 
     ''' <summary>
-    ''' Runs the registered exe's Main; its ServiceBase.Run comes back to RunServices.
+    ''' Runs the registered exe's Main in a domain of its own, so that the exe is that domain's entry
+    ''' assembly (My.Application.Info reads it); its ServiceBase.Run comes back to RunServices.
     ''' </summary>
     Private Sub Host(ByVal name As String)
         hostedName = name
-        Dim runService As FieldInfo = Type.GetType("System.ServiceProcess.ServiceBase, System.ServiceProcess, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a").GetField("RunService", BindingFlags.Static Or BindingFlags.NonPublic)
-        runService.SetValue(Nothing, [Delegate].CreateDelegate(runService.FieldType, GetType(ServiceControlManager).GetMethod("RunServices")))
+        Dim domain As AppDomain = AppDomain.CreateDomain(name)
+        domain.SetData("service", name)
+        domain.DoCallBack(AddressOf HandOver)
         Try
-            AppDomain.CurrentDomain.ExecuteAssembly(IO.File.ReadAllText(ServiceController.FileOf(name, "exe")))
+            domain.ExecuteAssembly(IO.File.ReadAllText(ServiceController.FileOf(name, "exe")))
         Finally
             SetState(ServiceControllerStatus.Stopped)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs in the service's domain and sets ServiceBase.RunService there.
+    ''' </summary>
+    Private Sub HandOver()
+        hostedName = CStr(AppDomain.CurrentDomain.GetData("service"))
+        Dim runService As FieldInfo = Type.GetType("System.ServiceProcess.ServiceBase, System.ServiceProcess, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a").GetField("RunService", BindingFlags.Static Or BindingFlags.NonPublic)
+        runService.SetValue(Nothing, [Delegate].CreateDelegate(runService.FieldType, GetType(ServiceControlManager).GetMethod("RunServices")))
     End Sub
 
     Private Sub SetState(ByVal state As ServiceControllerStatus)

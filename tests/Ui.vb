@@ -1,0 +1,63 @@
+''' <summary>
+''' Drives the desktop program's windows the way a user does.
+''' </summary>
+Public Module Ui
+
+    ''' <summary>
+    ''' Acts on the next window of type T once it is open (a modal dialog or a message box),
+    ''' from inside its own message loop.
+    ''' </summary>
+    Public Sub Answer(Of T As Form)(ByVal act As Action(Of T))
+        Answer(Function(f) TypeOf f Is T, Sub(f) act(CType(f, T)))
+    End Sub
+
+    Public Sub Answer(ByVal isWanted As Func(Of Form, Boolean), ByVal act As Action(Of Form))
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each open As Form In Application.OpenForms
+                                       If open.Visible AndAlso isWanted(open) Then
+                                           timer.Stop()
+                                           act(open)
+                                           Return
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>Closes the next message box and returns a function that gives its text.</summary>
+    Public Function AnswerMessage() As Func(Of String)
+        Dim text As String = Nothing
+        Answer(Function(f) f.GetType.Name = "MessageBoxForm", Sub(f)
+                                                                   text = CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f))
+                                                                   f.Close()
+                                                               End Sub)
+        Return Function() text
+    End Function
+
+    ''' <summary>Raises a handler that no control raises in a test (Leave, MouseMove, KeyPress...).</summary>
+    Public Sub Raise(ByVal target As Object, ByVal handler As String, ByVal e As EventArgs)
+        target.GetType.GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {target, e})
+    End Sub
+
+    ''' <summary>Opens the main window with the given settings saved, as a start of the program does.</summary>
+    Public Function Start(ByVal settings As WatchGroupClass) As WatchThis.Form1
+        WatchGroupClass.SerializeGroups(settings)
+        Dim main As New WatchThis.Form1
+        main.Show()
+        Application.DoEvents()
+        Return main
+    End Function
+
+    ''' <summary>Settings with email set up and the given jobs, each with one folder and one address.</summary>
+    Public Function Saved(ParamArray jobs() As String) As WatchGroupClass
+        Dim settings As New WatchGroupClass With {.username = "user", .password = "secret", .server = "127.0.0.1", .port = 2525, .sender = "watch@example.com"}
+        For Each job As String In jobs
+            Dim group As New FoldersGroupClass With {.groupName = job, .subject = "Subject [JOBNAME]", .textboxBody = "Body [JOBNAME]", .timerInterval = 15}
+            group.foldersInGroup.Add(New FolderClass With {.folderPath = IO.Path.Combine(Machine.Folder, job)})
+            group.emailAddresses.Add(New EmailClass With {.email = job.ToLower & "@example.com"})
+            settings.GroupsInWatch.Add(group)
+        Next
+        Return settings
+    End Function
+End Module
