@@ -29,11 +29,17 @@ Namespace CommonClasses
             End Using
         End Function
 
+        ''' <summary>
+        ''' Writes a new file and puts it in place in one step, so the other program never reads a
+        ''' file that is half written.
+        ''' </summary>
         Public Shared Sub SerializeGroups(ByVal groups As WatchGroupClass)
             IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(settingsPath))
-            Using writer As New IO.StreamWriter(settingsPath)
+            Dim written As String = settingsPath & "." & Guid.NewGuid.ToString("N")
+            Using writer As New IO.StreamWriter(written)
                 Call New XmlSerializer(GetType(WatchGroupClass)).Serialize(writer, groups)
             End Using
+            If IO.File.Exists(settingsPath) Then IO.File.Replace(written, settingsPath, Nothing) Else IO.File.Move(written, settingsPath)
         End Sub
     End Class
 

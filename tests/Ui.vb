@@ -35,6 +35,15 @@ Public Module Ui
         Return Function() text
     End Function
 
+    ''' <summary>Lets the window system deliver its events until done() holds or the time is up.</summary>
+    Public Sub Pump(ByVal done As Func(Of Boolean), Optional ByVal seconds As Double = 2)
+        Dim watch As Stopwatch = Stopwatch.StartNew
+        While Not done() AndAlso watch.Elapsed.TotalSeconds < seconds
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+    End Sub
+
     ''' <summary>Raises a handler that no control raises in a test (Leave, MouseMove, KeyPress...).</summary>
     Public Sub Raise(ByVal target As Object, ByVal handler As String, ByVal e As EventArgs)
         target.GetType.GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {target, e})

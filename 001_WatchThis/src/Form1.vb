@@ -817,8 +817,8 @@ Public Class Form1
             '-- Check if point on ListBox
             If itemIndex > -1 And oldValueGroups <> itemIndex Then
                 ttGroups.Active = False
-                ttGroups.Show(listbxGroups.Items(itemIndex).ToString, DirectCast(listbxGroups, IWin32Window))
                 ttGroups.Active = True
+                ttGroups.Show(listbxGroups.Items(itemIndex).ToString, DirectCast(listbxGroups, IWin32Window))
             ElseIf itemIndex = -1 Then
                 ttGroups.Active = False
             End If
@@ -849,8 +849,8 @@ Public Class Form1
             '-- Check if point on ListBox
             If itemIndex > -1 And itemIndex <> oldValueFolders Then
                 ttFolders.Active = False
-                ttFolders.Show(listbxFolders.Items(itemIndex).ToString, DirectCast(listbxFolders, IWin32Window))
                 ttFolders.Active = True
+                ttFolders.Show(listbxFolders.Items(itemIndex).ToString, DirectCast(listbxFolders, IWin32Window))
             ElseIf itemIndex = -1 Then
                 ttFolders.Active = False
             End If
@@ -881,8 +881,8 @@ Public Class Form1
             '-- Check if point on ListBox
             If itemIndex > -1 And oldValueAddress <> itemIndex Then
                 ttAddress.Active = False
-                ttAddress.Show(listbxAddress.Items(itemIndex).ToString, DirectCast(listbxAddress, IWin32Window))
                 ttAddress.Active = True
+                ttAddress.Show(listbxAddress.Items(itemIndex).ToString, DirectCast(listbxAddress, IWin32Window))
             ElseIf itemIndex = -1 Then
                 ttAddress.Active = False
             End If
@@ -1154,7 +1154,8 @@ Public Class Form1
     ''' </summary>
     Private Sub Form1SystemTray_MouseDoubleClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles Form1SystemTray.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            If Me.WindowState = FormWindowState.Normal Then
+            ' Mono reports a hidden window as Normal, so a hidden one counts as minimized.
+            If Me.Visible AndAlso Me.WindowState = FormWindowState.Normal Then
                 Me.WindowState = FormWindowState.Minimized
             Else
                 Me.Show()
@@ -1444,7 +1445,8 @@ Public Class Form1
     Private Sub HelpToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles HelpToolStripMenuItem.Click
 
         Dim siteToGo As String = "http://www.vendor.example/WatchThisHelp.html"
-        System.Diagnostics.Process.Start(siteToGo)
+        ' Mono on Linux cannot open a URL by itself, so the address goes to xdg-open.
+        System.Diagnostics.Process.Start("xdg-open", siteToGo)
 
     End Sub
 
