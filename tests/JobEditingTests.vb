@@ -4,6 +4,7 @@
 ''' </summary>
 <Collection("WatchThis")>
 Public Class JobEditingTests
+    Inherits WatchThisTest
 
     <Fact>
     Public Sub AddJobTakesOnlyANewNameAndGivesItTheDefaultText()

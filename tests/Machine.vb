@@ -33,6 +33,17 @@ Public Class Machine
     End Function
 End Class
 
+''' <summary>
+''' Every test leaves the service stopped, whatever its asserts did.
+''' </summary>
+Public MustInherit Class WatchThisTest
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Machine.Status <> "Stopped" Then ServiceControlManager.Main({"stop", Machine.ServiceName})
+    End Sub
+End Class
+
 <CollectionDefinition("WatchThis")>
 Public Class WatchThisCollection
     Implements ICollectionFixture(Of Machine)

@@ -3,6 +3,7 @@
 ''' </summary>
 <Collection("WatchThis")>
 Public Class ServiceControlTests
+    Inherits WatchThisTest
 
     <Fact>
     Public Sub StartShowsTheSavedJobsAndLocksEditingWhileTheServiceRuns()

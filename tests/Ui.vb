@@ -14,13 +14,15 @@ Public Module Ui
     Public Sub Answer(ByVal isWanted As Func(Of Form, Boolean), ByVal act As Action(Of Form))
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
-                                   For Each open As Form In Application.OpenForms
-                                       If open.Visible AndAlso isWanted(open) Then
-                                           timer.Stop()
-                                           act(open)
-                                           Return
-                                       End If
-                                   Next
+                                   Dim found As Form = Nothing
+                                   Try
+                                       found = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(open) open.Visible AndAlso isWanted(open))
+                                   Catch ex As InvalidOperationException
+                                   End Try
+                                   If found Is Nothing Then Return
+                                   timer.Stop()
+                                   ' Through the window's own thread: the service's calls show theirs on a remoting thread.
+                                   found.BeginInvoke(Sub() act(found))
                                End Sub
         timer.Start()
     End Sub
@@ -46,8 +48,21 @@ Public Module Ui
 
     ''' <summary>Raises a handler that no control raises in a test (Leave, MouseMove, KeyPress...).</summary>
     Public Sub Raise(ByVal target As Object, ByVal handler As String, ByVal e As EventArgs)
-        target.GetType.GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(target, {target, e})
+        CallPrivate(target, handler, target, e)
     End Sub
+
+    ''' <summary>Calls a private or protected method, as the program's own events and timers do.</summary>
+    Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Dim method As Reflection.MethodInfo = target.GetType.GetMethods(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Single(Function(m) m.Name = name AndAlso m.GetParameters.Length = args.Length)
+        Return method.Invoke(target, args)
+    End Function
+
+    ''' <summary>A private field or WithEvents member.</summary>
+    Public Function Member(ByVal target As Object, ByVal name As String) As Object
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim field As Reflection.FieldInfo = target.GetType.GetField(name, flags)
+        Return If(field IsNot Nothing, field.GetValue(target), target.GetType.GetProperty(name, flags).GetValue(target))
+    End Function
 
     ''' <summary>Opens the main window with the given settings saved, as a start of the program does.</summary>
     Public Function Start(ByVal settings As WatchGroupClass) As WatchThis.Form1

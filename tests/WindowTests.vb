@@ -3,6 +3,7 @@
 ''' </summary>
 <Collection("WatchThis")>
 Public Class WindowTests
+    Inherits WatchThisTest
 
     <Fact>
     Public Sub FirstRunAsksForEmailSettingsAndSaveStoresThem()
@@ -130,6 +131,35 @@ Public Class WindowTests
             Assert.Equal(pair.Item1.Items(0).ToString, tip.Text)
             Assert.True(tip.Visible)
         Next
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ANewerVersionOnTheSiteOpensTheUpdateDialog()
+        Dim shown As Boolean = False
+        Using New VersionProxy("1.1.0.9")
+            Answer(Of WatchThis.updateVersion)(Sub(dialog)
+                                                   shown = True
+                                                   dialog.btnOK.PerformClick()
+                                               End Sub)
+            Start(Saved("Alpha")).Close()
+        End Using
+        Assert.True(shown)
+    End Sub
+
+    <Fact>
+    Public Sub TheSameOrAnOlderVersionOrNoAnswerIsNoUpdate()
+        Dim main As WatchThis.Form1 = Start(Saved("Alpha"))
+        Dim checkVersion = Function() CBool(GetType(WatchThis.Form1).GetMethod("checkVersion", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(main, Nothing))
+        Assert.False(checkVersion())
+        For Each version As String In {"1.1.0.8", "1.0.9.9"}
+            Using New VersionProxy(version)
+                Assert.False(checkVersion())
+            End Using
+        Next
+        Using New VersionProxy("1.1.1.0")
+            Assert.True(checkVersion())
+        End Using
         main.Close()
     End Sub
 End Class
