@@ -162,4 +162,22 @@ Public Class WindowTests
         End Using
         main.Close()
     End Sub
+
+    <Fact>
+    Public Sub TheProgramStartsWithItsSplashThenTheMainWindow()
+        WatchGroupClass.SerializeGroups(Saved("Alpha"))
+        Dim start As New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "WatchThis.exe") & """") With {.UseShellExecute = False}
+        start.EnvironmentVariables("http_proxy") = "http://127.0.0.1:9"
+        Dim program As Process = Process.Start(start)
+        Dim shown As New HashSet(Of String) From {"WatchThis", "Version 1.01", "Created by Sample Vendor", "Watch This"}
+        Dim seen As New HashSet(Of String)
+        Dim watch As Stopwatch = Stopwatch.StartNew
+        While Not shown.IsSubsetOf(seen) AndAlso watch.Elapsed.TotalSeconds < 30
+            Dim windows As New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            Dim tree As String = Process.Start(windows).StandardOutput.ReadToEnd
+            seen.UnionWith(shown.Where(Function(name) tree.Contains("""" & name & """")))
+        End While
+        program.Kill()
+        Assert.Subset(seen, shown)
+    End Sub
 End Class
