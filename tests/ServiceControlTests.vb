@@ -9,6 +9,7 @@ Public Class ServiceControlTests
     Public Sub StartShowsTheSavedJobsAndLocksEditingWhileTheServiceRuns()
         Dim settings As WatchGroupClass = Saved("Alpha", "Beta")
         settings.GroupsInWatch(0).enableJob = False
+        settings.donotsendBlankEmail = False
         WatchGroupClass.SerializeGroups(settings)
         ServiceControlManager.Main({"start", Machine.ServiceName})
         Dim main As WatchThis.Form1 = Start(settings)
@@ -20,6 +21,8 @@ Public Class ServiceControlTests
         Assert.Equal("Body [JOBNAME]", main.txtbxBody.Text)
         Assert.Equal(15D, main.updownTimeMin.Value)
         Assert.False(main.chkboxJobEnabled.Checked)
+        Assert.False(main.chkboxEmptyEmail.Checked)
+        Assert.True(main.chkbxPreview.Checked)
         Assert.Equal("Service is currently running", main.lblServiceStatus.Text)
         Assert.EndsWith("\Run.png", main.picboxServiceStatus.ImageLocation)
         Assert.False(main.tblPanelJobs.Enabled)
