@@ -26,10 +26,7 @@ Public Class SmtpServer
 
     ''' <summary>Waits up to the given seconds for the count of messages.</summary>
     Public Function WaitFor(ByVal count As Integer, ByVal seconds As Double) As String()
-        Dim watch As Stopwatch = Stopwatch.StartNew
-        While Messages.Count < count AndAlso watch.Elapsed.TotalSeconds < seconds
-            Threading.Thread.Sleep(100)
-        End While
+        Pump(Function() Messages.Count >= count, seconds)
         Return Messages.ToArray
     End Function
 

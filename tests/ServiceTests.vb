@@ -29,13 +29,6 @@ Public Class ServiceTests
         Return String.Join(vbLf, IO.Directory.GetFiles(Machine.EventFolder, "*", IO.SearchOption.AllDirectories).Select(Function(f) IO.File.ReadAllText(f)))
     End Function
 
-    Private Shared Sub WaitUntil(ByVal done As Func(Of Boolean), ByVal seconds As Double)
-        Dim watch As Stopwatch = Stopwatch.StartNew
-        While Not done() AndAlso watch.Elapsed.TotalSeconds < seconds
-            Threading.Thread.Sleep(100)
-        End While
-    End Sub
-
     Private Shared Function Catalogued(ByVal since As Date) As Func(Of Boolean)
         Return Function()
                    Try
@@ -54,7 +47,7 @@ Public Class ServiceTests
         WatchGroupClass.SerializeGroups(settings)
         Dim started As Date = Date.UtcNow
         ServiceControlManager.Main({"start", Machine.ServiceName})
-        WaitUntil(Catalogued(started), 10)
+        Pump(Catalogued(started), 10)
         Assert.InRange(WatchGroupClass.DeserializeGroups.GroupsInWatch(0).timeLastRun, started, Date.UtcNow)
     End Sub
 
@@ -74,7 +67,7 @@ Public Class ServiceTests
             WatchGroupClass.SerializeGroups(settings)
             Dim started As Date = Date.UtcNow
             ServiceControlManager.Main({"start", Machine.ServiceName})
-            WaitUntil(Catalogued(started), 10)
+            Pump(Catalogued(started), 10)
             IO.Directory.CreateDirectory(IO.Path.Combine(Machine.Folder, "Alpha", "sub"))
             IO.File.WriteAllText(IO.Path.Combine(Machine.Folder, "Alpha", "sub", "new.txt"), "new")
             IO.File.Delete(IO.Path.Combine(Machine.Folder, "Alpha", "old.txt"))
@@ -106,7 +99,7 @@ Public Class ServiceTests
             Dim main As WatchThis.Form1 = Start(settings)
             Dim started As Date = Date.UtcNow
             ServiceControlManager.Main({"start", Machine.ServiceName})
-            WaitUntil(Catalogued(started), 10)
+            Pump(Catalogued(started), 10)
             IO.File.WriteAllText(IO.Path.Combine(Machine.Folder, "Alpha", "before.txt"), "before")
 
             Dim preview As String = Nothing
@@ -158,7 +151,7 @@ Public Class ServiceTests
         Dim result As Func(Of String) = AnswerMessage()
         Raise(main, "btnCheckNow_Click", EventArgs.Empty)
         Pump(Function() result() IsNot Nothing, 20)
-        WaitUntil(Function() EventLogText().Contains("Error occured while sending mail asynchronously"), 10)
+        Pump(Function() EventLogText().Contains("Error occured while sending mail asynchronously"), 10)
         Assert.Contains("Error occured while sending mail asynchronously", EventLogText())
         main.Close()
     End Sub
@@ -193,7 +186,7 @@ Public Class ServiceTests
         Dim service As New WatchThis.Service1
         CallPrivate(service, "OnStart", CObj(New String() {}))
         Dim timer As Timers.Timer = CType(Member(service, "iTimer"), Timers.Timer)
-        WaitUntil(Function() timer.Enabled, 10)
+        Pump(Function() timer.Enabled, 10)
         Assert.True(timer.Enabled)
         CallPrivate(service, "OnPause")
         Assert.False(timer.Enabled)

@@ -108,10 +108,7 @@ Public Class WindowTests
         Environment.SetEnvironmentVariable("PATH", bin & ":" & Environment.GetEnvironmentVariable("PATH"))
         Dim main As WatchThis.Form1 = Start(Saved("Alpha"))
         main.HelpToolStripMenuItem.PerformClick()
-        Dim watch As Stopwatch = Stopwatch.StartNew
-        While Not IO.File.Exists(opened) AndAlso watch.Elapsed.TotalSeconds < 5
-            Threading.Thread.Sleep(100)
-        End While
+        Pump(Function() IO.File.Exists(opened), 5)
         Assert.Equal("http://www.vendor.example/WatchThisHelp.html", IO.File.ReadAllText(opened).Trim)
         main.Close()
     End Sub
