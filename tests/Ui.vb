@@ -64,6 +64,27 @@ Public Module Ui
         Return If(field IsNot Nothing, field.GetValue(target), target.GetType.GetProperty(name, flags).GetValue(target))
     End Function
 
+    ''' <summary>Runs an X tool (xwininfo, xdotool) on the test display and returns what it prints.</summary>
+    Public Function X(ByVal tool As String, ByVal arguments As String) As String
+        Using running As Process = Process.Start(New ProcessStartInfo(tool, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return running.StandardOutput.ReadToEnd
+        End Using
+    End Function
+
+    ''' <summary>Whether the form is really on screen: its X window mapped, and all windows around it.</summary>
+    Public Function OnScreen(ByVal form As Form) As Boolean
+        Return X("xwininfo", "-id " & form.Handle.ToString).Contains("IsViewable")
+    End Function
+
+    ''' <summary>
+    ''' Minimizes the form as the title bar's button does: the window manager iconifies the top-level
+    ''' X window, the parent of the form's handle under Mono.
+    ''' </summary>
+    Public Sub MinimizeByWindowManager(ByVal form As Form)
+        Dim tree As String = X("xwininfo", "-tree -id " & form.Handle.ToString)
+        X("xdotool", "windowminimize " & Text.RegularExpressions.Regex.Match(tree, "Parent window id: (0x[0-9a-f]+)").Groups(1).Value)
+    End Sub
+
     ''' <summary>Opens the main window with the given settings saved, as a start of the program does.</summary>
     Public Function Start(ByVal settings As WatchGroupClass) As WatchThis.Form1
         WatchGroupClass.SerializeGroups(settings)

@@ -62,8 +62,9 @@ Public Class WindowTests
     <Fact>
     Public Sub MinimizeHidesToTheTrayWithABalloonAndTheTrayBringsItBack()
         Dim main As WatchThis.Form1 = Start(Saved("Alpha"))
-        main.WindowState = FormWindowState.Minimized
-        Pump(Function() Not main.Visible)
+        Pump(Function() OnScreen(main), 5)
+        MinimizeByWindowManager(main)
+        Pump(Function() Not main.Visible, 5)
         Assert.False(main.Visible)
         Dim balloon As WatchThis.notificationBalloon = Application.OpenForms.OfType(Of WatchThis.notificationBalloon).Single
         Assert.Equal("WatchThis is still running in the background.", balloon.lblMessage.Text)
@@ -72,14 +73,17 @@ Public Class WindowTests
         Assert.True(balloon.IsDisposed)
         Assert.InRange(watch.Elapsed.TotalSeconds, 2, 6)
 
-        Raise(main, "Form1SystemTray_MouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
-        Pump(Function() main.Visible)
-        Assert.True(main.Visible)
+        Dim trayClick As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
+        Raise(main, "Form1SystemTray_MouseDoubleClick", trayClick)
+        Pump(Function() OnScreen(main), 5)
+        Assert.True(OnScreen(main))
         Assert.Equal(FormWindowState.Normal, main.WindowState)
-        main.Hide()
+        Raise(main, "Form1SystemTray_MouseDoubleClick", trayClick)
+        Pump(Function() Not OnScreen(main), 5)
+        Assert.False(OnScreen(main))
         main.RestoreToolStripMenuItem.PerformClick()
-        Pump(Function() main.Visible)
-        Assert.True(main.Visible)
+        Pump(Function() OnScreen(main), 5)
+        Assert.True(OnScreen(main))
         main.Close()
         For Each left As Form In Application.OpenForms.OfType(Of WatchThis.notificationBalloon).ToList
             left.Close()
@@ -170,8 +174,7 @@ Public Class WindowTests
         Dim seen As New HashSet(Of String)
         Dim watch As Stopwatch = Stopwatch.StartNew
         While Not shown.IsSubsetOf(seen) AndAlso watch.Elapsed.TotalSeconds < 30
-            Dim windows As New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-            Dim tree As String = Process.Start(windows).StandardOutput.ReadToEnd
+            Dim tree As String = X("xwininfo", "-root -tree")
             seen.UnionWith(shown.Where(Function(name) tree.Contains("""" & name & """")))
         End While
         program.Kill()

@@ -1158,15 +1158,19 @@ Public Class Form1
             If Me.Visible AndAlso Me.WindowState = FormWindowState.Normal Then
                 Me.WindowState = FormWindowState.Minimized
             Else
-                Me.Show()
+                ' form1_resize made the window again while minimized; made again as Normal, it shows on screen.
                 Me.WindowState = FormWindowState.Normal
+                Me.ShowInTaskbar = True
+                Me.Show()
             End If
         End If
     End Sub
 
     Private Sub RestoreToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles RestoreToolStripMenuItem.Click
-        Me.Show()
+        ' As in the tray click: Normal first, then ShowInTaskbar makes the window again as Normal.
         Me.WindowState = FormWindowState.Normal
+        Me.ShowInTaskbar = True
+        Me.Show()
     End Sub
 
     ''' <summary>
