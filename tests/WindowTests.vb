@@ -79,11 +79,12 @@ Public Class WindowTests
         Assert.True(OnScreen(main))
         Assert.Equal(FormWindowState.Normal, main.WindowState)
         Raise(main, "Form1SystemTray_MouseDoubleClick", trayClick)
-        Pump(Function() Not OnScreen(main), 5)
+        Pump(Function() Not main.Visible AndAlso Not OnScreen(main), 5)
         Assert.False(OnScreen(main))
         main.RestoreToolStripMenuItem.PerformClick()
         Pump(Function() OnScreen(main), 5)
         Assert.True(OnScreen(main))
+        Assert.Equal({"Alpha"}, main.listbxGroups.Items.Cast(Of String))
         main.Close()
         For Each left As Form In Application.OpenForms.OfType(Of WatchThis.notificationBalloon).ToList
             left.Close()

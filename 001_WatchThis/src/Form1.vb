@@ -24,7 +24,7 @@ Public Class Form1
     Private _ipcForm1CH As IpcChannel = Nothing
     ''' <summary>
     ''' This flag is set only in Form1_Shown. The CheckedChanged handlers test it, so the Checked
-    ''' values assigned during Load do not trigger saves.
+    ''' values assigned during Load do not trigger saves. Form1_Load tests it too, so it runs once.
     ''' </summary>
     Private _isDoneLoading As Boolean = False
 
@@ -45,6 +45,8 @@ Public Class Form1
     End Enum
 
     Private Sub Form1_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        ' Mono raises Load again each time the window is made anew (ShowInTaskbar); it runs once, as on Windows.
+        If _isDoneLoading Then Exit Sub
         Try
             '-- Set waiting cursor
             Me.Cursor = Cursors.WaitCursor
