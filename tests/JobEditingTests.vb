@@ -104,21 +104,23 @@ Public Class JobEditingTests
     <Fact>
     Public Sub AddAddressKeepsAnInvalidOneOpenAndRefusesADuplicate()
         Dim main As WatchThis.Form1 = Start(Saved("Alpha"))
-        Dim errorShown As String = Nothing
+        Dim errorsShown As New List(Of String)
         Answer(Of WatchThis.AddEmail)(Sub(dialog)
-                                          dialog.txtbxAdd1.Text = "not an address"
-                                          dialog.btnOK.PerformClick()
-                                          If dialog.Visible AndAlso dialog.lblAddEmailError.Visible Then errorShown = dialog.lblAddEmailError.Text
-                                          dialog.txtbxAdd1.Text = "new@example.com"
+                                          For Each text As String In {"not an address", "write to bob@example.com please"}
+                                              dialog.txtbxAdd1.Text = text
+                                              dialog.btnOK.PerformClick()
+                                              If dialog.Visible AndAlso dialog.lblAddEmailError.Visible Then errorsShown.Add(dialog.lblAddEmailError.Text)
+                                          Next
+                                          dialog.txtbxAdd1.Text = "new.one@mail.example.com"
                                           dialog.btnOK.PerformClick()
                                       End Sub)
         main.btnAddAddress.PerformClick()
-        Assert.Equal("Address not valid. Please make sure it is correct before submitting.", errorShown)
-        Assert.Equal({"alpha@example.com", "new@example.com"}, main.listbxAddress.Items.Cast(Of String))
-        Assert.Equal("new@example.com", WatchGroupClass.DeserializeGroups.GroupsInWatch(0).emailAddresses(1).email)
+        Assert.Equal(Enumerable.Repeat("Address not valid. Please make sure it is correct before submitting.", 2), errorsShown)
+        Assert.Equal({"alpha@example.com", "new.one@mail.example.com"}, main.listbxAddress.Items.Cast(Of String))
+        Assert.Equal("new.one@mail.example.com", WatchGroupClass.DeserializeGroups.GroupsInWatch(0).emailAddresses(1).email)
 
         Answer(Of WatchThis.AddEmail)(Sub(dialog)
-                                          dialog.txtbxAdd1.Text = "new@example.com"
+                                          dialog.txtbxAdd1.Text = "new.one@mail.example.com"
                                           dialog.btnOK.PerformClick()
                                       End Sub)
         Dim message As Func(Of String) = AnswerMessage()

@@ -35,6 +35,18 @@ Public Class ServiceControlTests
         Assert.EndsWith("\Stop.png", main.picboxServiceStatus.ImageLocation)
         Assert.True(main.tblPanelJobs.Enabled)
         main.Close()
+
+        ' With no service installed the jobs are listed all the same, and editing is open.
+        Environment.SetEnvironmentVariable("WATCHTHIS_SCM_DIR", IO.Path.Combine(Machine.Folder, "none"))
+        Try
+            main = Start(settings)
+        Finally
+            Environment.SetEnvironmentVariable("WATCHTHIS_SCM_DIR", IO.Path.Combine(Machine.Folder, "scm"))
+        End Try
+        Assert.Equal({"Alpha", "Beta"}, main.listbxGroups.Items.Cast(Of String))
+        Assert.Equal("Service is currently stopped", main.lblServiceStatus.Text)
+        Assert.True(main.tblPanelJobs.Enabled)
+        main.Close()
     End Sub
 
     <Fact>

@@ -44,7 +44,8 @@ Public Class AddEmail
     End Sub
 
     Private Function ValidateEmailAddress(ByVal emailAddress As String) As Boolean
-        Dim pattern = "\w+@[a-zA-Z0-9_]+?\.[a-zA-Z]{2,3}"
+        ' The whole text must be one address; dots in either part and longer endings are allowed.
+        Dim pattern = "^[\w.+'-]+@[a-zA-Z0-9_-]+(\.[a-zA-Z0-9_-]+)*\.[a-zA-Z]{2,}$"
         ' A null address makes IsMatch throw, which ends up returning False.
         Try
             If Regex.IsMatch(emailAddress, pattern) Then

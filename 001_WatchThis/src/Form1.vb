@@ -70,16 +70,20 @@ Public Class Form1
             '-- Check if service is running
             Dim sc As System.ServiceProcess.ServiceController = New System.ServiceProcess.ServiceController("WatchThis_WindowsService")
             ' Reading Status below throws InvalidOperationException when no service with this name
-            ' is installed. The Catch then ends Load before the job list is filled.
+            ' is installed; the service then counts as stopped and Load goes on to list the jobs.
             Dim tickCount As Integer = System.Environment.TickCount
             Dim timeout As TimeSpan = TimeSpan.FromMilliseconds(2000) '-- Timeout at 2 sec
 
             '-- Get current status of service
-            If sc.Status = ServiceProcess.ServiceControllerStatus.Running Then
-                isServiceRunning = True
-            Else
+            Try
+                If sc.Status = ServiceProcess.ServiceControllerStatus.Running Then
+                    isServiceRunning = True
+                Else
+                    isServiceRunning = False
+                End If
+            Catch ex As InvalidOperationException
                 isServiceRunning = False
-            End If
+            End Try
 
             '-- Populate jobs into list
             If watchGroup.GroupsInWatch.Count > 0 Then
@@ -200,8 +204,8 @@ Public Class Form1
             Dim remoteVersionUri As String = "http://www.vendor.example/watchthisversion.txt"
             Dim webClientObj As New System.Net.WebClient
             Dim remoteVersionString As String = webClientObj.DownloadString(remoteVersionUri)
-            Dim remoteVersion As Integer = remoteVersionString.Replace(".", "")
-            Dim localVersion As Integer = Application.ProductVersion.Replace(".", "")
+            Dim remoteVersion As New Version(remoteVersionString)
+            Dim localVersion As New Version(Application.ProductVersion)
             If remoteVersion > localVersion Then Return True
         Catch ex As Exception
             Return False
@@ -944,8 +948,7 @@ Public Class Form1
                         watchGroup.username = settingsForm.txtbxUser.Text
                         watchGroup.anonLogin = settingsForm.chkboxAnonLogin.Checked
                         Dim portTemp As String = settingsForm.txtbxPort.Text
-                        ' Integer.TryParse sets port to 0 when the text is not a whole number. A
-                        ' bad entry is therefore saved as 0 rather than keeping the previous port.
+                        ' The dialog returns OK only for a port from 1 to 65535, so this parse succeeds.
                         Integer.TryParse(portTemp, watchGroup.port)
 
                         '-- Save data

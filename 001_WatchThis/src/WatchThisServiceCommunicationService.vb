@@ -60,6 +60,7 @@ Public Class WatchThisServiceCommunicationService
                 If g > 0 Then
                     Dim newPreview As New previewEmail(watchGroup.GroupsInWatch, timeNow)
                     Dim dResult As DialogResult = newPreview.ShowDialog()
+                    newPreview.Dispose()
 
                     If dResult = DialogResult.OK Then
                         Return True

@@ -42,9 +42,8 @@ Public Class emailSettingsForm
 
         'Validate the Port Number
         success = Integer.TryParse(txtbxPort.Text, portnum)
-        ' TryParse fails on empty text too, so only non-empty, non-numeric text is rejected. An
-        ' empty port still returns OK, and any Integer passes, such as 0 or 70000.
-        If (Not success) And (txtbxPort.Text <> String.Empty) Then
+        ' TryParse fails on empty text too, so empty, non-numeric and out-of-range ports are rejected.
+        If (Not success) Or (portnum < 1) Or (portnum > 65535) Then
             lblPortError.Text = "Please enter a valid port number."
             lblPortError.Show()
         Else
