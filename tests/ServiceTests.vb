@@ -175,6 +175,9 @@ Public Class ServiceTests
             Assert.Equal(3, send(settings, "Alpha"))
             settings.GroupsInWatch(0).foldersInGroup.Clear()
             Assert.Equal(2, send(settings, "Alpha"))
+            ' The manual check does not report success when the email settings are incomplete.
+            settings.sender = ""
+            Assert.Equal(-999, CInt(CallPrivate(service, "CheckNowSendEmail")))
             Assert.Empty(smtp.WaitFor(1, 1))
         End Using
     End Sub

@@ -29,6 +29,9 @@ Public Class Service1
     Private WithEvents bwCheckDirectoryAndSendEmail As New System.ComponentModel.BackgroundWorker
     Private WithEvents bwTimerCheckAndSend As New System.ComponentModel.BackgroundWorker
     Private WithEvents bwCheckInitialCatalogue As New System.ComponentModel.BackgroundWorker
+    ' Held by the manual and the timer check, so they never change watchGroup, the bodies and
+    ' jobAllInfoList, or save, at the same time.
+    Private ReadOnly checkLock As New Object
     Public Sub New()
         MyBase.New()
 
@@ -452,6 +455,13 @@ Public Class Service1
 
         'If no error occurred, mail is sent!
 
+        ' The message, with the logo's stream, and the client are done with once the send ends.
+        ' Mono's MailMessage.Dispose leaves the views open, so they are disposed here as well.
+        For Each view As System.Net.Mail.AlternateView In mailMessage.AlternateViews
+            view.Dispose()
+        Next
+        mailMessage.Dispose()
+        CType(sender, System.Net.Mail.SmtpClient).Dispose()
     End Sub
     ''' <summary>
     ''' Sends the report for one named group. enableJob is not checked here; the caller does that.
@@ -790,6 +800,7 @@ Public Class Service1
     Private Sub checkDirectoryInfo(ByVal groupname As String)
 
 
+        Dim textforemail As String = String.Empty
         Try
 
             Dim subject As String = System.DateTime.Now.ToString
@@ -802,7 +813,6 @@ Public Class Service1
             WriteToLogFile("CheckDirectoryInfo inspecting group: " + groupname.ToString)
 
             'Get the body of the watchfolder group where the contents needs to be replaced
-            Dim textforemail As String = String.Empty
             ' The existing body is set aside and cleared so this pass's entries start from empty.
             ' It is appended back after them at 840, so the newest changes always come first in
             ' the report.
@@ -948,6 +958,10 @@ Public Class Service1
 
         Catch ex As Exception
             Logging.WriteEvent("Error in checkDirectoryInfo(groupname): " & ex.Message, "WatchThis_WindowsService", EventLogEntryType.Error, "Application")
+            ' A folder that cannot be walked must not cost the report the text set aside above.
+            For Each fg As FoldersGroupClass In watchGroup.GroupsInWatch
+                If fg.groupName = groupname Then fg.body = fg.body & textforemail
+            Next
         End Try
 
     End Sub
@@ -1006,11 +1020,12 @@ Public Class Service1
         Catch ex As Exception
             Logging.WriteEvent("Error in CheckNowSendEmail(): " & ex.Message, "WatchThis_WindowsService", EventLogEntryType.Error, "Application")
         End Try
-        Return 0
+        Return -999
     End Function
     Private Sub bwCheckDirectoryAndSendEmail_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bwCheckDirectoryAndSendEmail.DoWork
         Dim channel As New System.Runtime.Remoting.Channels.Ipc.IpcChannel
 
+        Threading.Monitor.Enter(checkLock)
         Try
             ' The first pass fills the bodies and saves them so the desktop program can show them
             ' in its preview.
@@ -1056,6 +1071,7 @@ Public Class Service1
 
 
         Finally
+            Threading.Monitor.Exit(checkLock)
             If Not IsNothing(channel) Then
                 System.Runtime.Remoting.Channels.ChannelServices.UnregisterChannel(channel)
             End If
@@ -1073,6 +1089,7 @@ Public Class Service1
 
         'this function will contain no IPC channel because we do not want to subscribe to the main program
 
+        Threading.Monitor.Enter(checkLock)
         Try
 
 
@@ -1084,6 +1101,8 @@ Public Class Service1
             Logging.WriteEvent("Error during timer check and send: " & ex.Message, "WatchThis_WindowsService", EventLogEntryType.Error, "Application")
 
 
+        Finally
+            Threading.Monitor.Exit(checkLock)
         End Try
 
 
