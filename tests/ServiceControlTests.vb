@@ -37,11 +37,12 @@ Public Class ServiceControlTests
         main.Close()
 
         ' With no service installed the jobs are listed all the same, and editing is open.
+        Dim services As String = Environment.GetEnvironmentVariable("WATCHTHIS_SCM_DIR")
         Environment.SetEnvironmentVariable("WATCHTHIS_SCM_DIR", IO.Path.Combine(Machine.Folder, "none"))
         Try
             main = Start(settings)
         Finally
-            Environment.SetEnvironmentVariable("WATCHTHIS_SCM_DIR", IO.Path.Combine(Machine.Folder, "scm"))
+            Environment.SetEnvironmentVariable("WATCHTHIS_SCM_DIR", services)
         End Try
         Assert.Equal({"Alpha", "Beta"}, main.listbxGroups.Items.Cast(Of String))
         Assert.Equal("Service is currently stopped", main.lblServiceStatus.Text)

@@ -814,7 +814,7 @@ Public Class Service1
 
             'Get the body of the watchfolder group where the contents needs to be replaced
             ' The existing body is set aside and cleared so this pass's entries start from empty.
-            ' It is appended back after them at 840, so the newest changes always come first in
+            ' It is appended back after them in Finally, so the newest changes always come first in
             ' the report.
             For Each foldersgroup As FoldersGroupClass In watchGroup.GroupsInWatch
                 If foldersgroup.groupName = groupname Then
@@ -945,22 +945,19 @@ Public Class Service1
                     Exit For
                 End If
             Next
-            'Return the body of the watchfolder group where the contents from step 1 
-            For Each fg As FoldersGroupClass In watchGroup.GroupsInWatch
-                'look for that same watch folder group and add the previously deleted text body
-                If fg.groupName = groupname Then
-                    fg.body = fg.body & textforemail
-                End If
-            Next
-
             Return
 
 
         Catch ex As Exception
             Logging.WriteEvent("Error in checkDirectoryInfo(groupname): " & ex.Message, "WatchThis_WindowsService", EventLogEntryType.Error, "Application")
-            ' A folder that cannot be walked must not cost the report the text set aside above.
+        Finally
+            'Return the body of the watchfolder group where the contents from step 1 
+            ' This runs also when a folder cannot be walked, so the report keeps the text set aside.
             For Each fg As FoldersGroupClass In watchGroup.GroupsInWatch
-                If fg.groupName = groupname Then fg.body = fg.body & textforemail
+                'look for that same watch folder group and add the previously deleted text body
+                If fg.groupName = groupname Then
+                    fg.body = fg.body & textforemail
+                End If
             Next
         End Try
 
