@@ -148,7 +148,7 @@ Public Class JobEditingTests
         main.txtbxSubj.Text = "New subject"
         main.txtbxBody.Text = "New body"
         Assert.Equal("Subject [JOBNAME]", WatchGroupClass.DeserializeGroups.GroupsInWatch(0).subject)
-        Raise(main, "txtbxSubj_TextChanged", EventArgs.Empty)
+        Raise(main, "txtbxSubj_Leave", EventArgs.Empty)
         Raise(main, "txtbxBody_Leave", EventArgs.Empty)
         Dim stored As FoldersGroupClass = WatchGroupClass.DeserializeGroups.GroupsInWatch(0)
         Assert.Equal("New subject", stored.subject)

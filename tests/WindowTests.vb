@@ -74,11 +74,11 @@ Public Class WindowTests
         Assert.InRange(watch.Elapsed.TotalSeconds, 2, 6)
 
         Dim trayClick As New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)
-        Raise(main, "Form1SystemTray_MouseDoubleClick", trayClick)
+        Raise(main, "Form1SystemTray_MouseClick", trayClick)
         Pump(Function() OnScreen(main), 5)
         Assert.True(OnScreen(main))
         Assert.Equal(FormWindowState.Normal, main.WindowState)
-        Raise(main, "Form1SystemTray_MouseDoubleClick", trayClick)
+        Raise(main, "Form1SystemTray_MouseClick", trayClick)
         Pump(Function() Not main.Visible AndAlso Not OnScreen(main), 5)
         Assert.False(OnScreen(main))
         main.RestoreToolStripMenuItem.PerformClick()

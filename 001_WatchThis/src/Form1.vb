@@ -1046,10 +1046,9 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Despite its name, this is bound to Leave. The subject is stored once when focus leaves the
-    ''' box, not on every keystroke.
+    ''' The subject is stored once when focus leaves the box, not on every keystroke.
     ''' </summary>
-    Private Sub txtbxSubj_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtbxSubj.Leave
+    Private Sub txtbxSubj_Leave(sender As System.Object, e As System.EventArgs) Handles txtbxSubj.Leave
         Me.Cursor = Cursors.WaitCursor
         Me.UseWaitCursor = True
         '-- Call save subject code
@@ -1154,10 +1153,9 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Despite the name, this handles a single MouseClick. A left click toggles between normal and
-    ''' minimized, and minimized hides through form1_resize.
+    ''' A left click toggles between normal and minimized, and minimized hides through form1_resize.
     ''' </summary>
-    Private Sub Form1SystemTray_MouseDoubleClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles Form1SystemTray.MouseClick
+    Private Sub Form1SystemTray_MouseClick(sender As System.Object, e As System.Windows.Forms.MouseEventArgs) Handles Form1SystemTray.MouseClick
         If e.Button = Windows.Forms.MouseButtons.Left Then
             ' Mono reports a hidden window as Normal, so a hidden one counts as minimized.
             If Me.Visible AndAlso Me.WindowState = FormWindowState.Normal Then

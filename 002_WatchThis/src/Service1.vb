@@ -355,7 +355,7 @@ Public Class Service1
     End Sub
 
 
-    Private Sub timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles iTimer.Elapsed
+    Private Sub iTimer_Elapsed(ByVal sender As Object, ByVal e As System.EventArgs) Handles iTimer.Elapsed
         WriteToLogFile("Timer Tick 1")
 
 
