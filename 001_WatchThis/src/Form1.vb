@@ -38,7 +38,7 @@ Public Class Form1
 
     ''' <summary>
     ''' Custom service commands must lie between 128 and 255. 128 (&amp;H80) is the value
-    ''' btnCheckNow_Click sends through ExecuteCommand, where it is repeated as a local constant.
+    ''' btnCheckNow_Click sends through ExecuteCommand.
     ''' </summary>
     Enum commands
         checkDirectory = &H80
@@ -71,8 +71,6 @@ Public Class Form1
             Dim sc As System.ServiceProcess.ServiceController = New System.ServiceProcess.ServiceController("WatchThis_WindowsService")
             ' Reading Status below throws InvalidOperationException when no service with this name
             ' is installed; the service then counts as stopped and Load goes on to list the jobs.
-            Dim tickCount As Integer = System.Environment.TickCount
-            Dim timeout As TimeSpan = TimeSpan.FromMilliseconds(2000) '-- Timeout at 2 sec
 
             '-- Get current status of service
             Try
@@ -313,9 +311,6 @@ Public Class Form1
                         ' appended to the model and to the list together, then saved.
                         aFolder.folderPath = selectedPath
 
-                        '-- Populate the folderclass with information
-                        Dim groupName As String = watchGroup.GroupsInWatch(selectedGroup).groupName
-
                         ' 1.1.0.8 End
 
                         '-- Add folder object to the watchGroup object
@@ -365,10 +360,7 @@ Public Class Form1
 
                 ' 1.1.0.8 Start
                 '-- Delete in business logic, then update listbox
-                Dim aGroup As String = watchGroup.GroupsInWatch(selectedGroup).groupName
-
                 '-- Delete item, then save
-                Dim aFolder As String = watchGroup.GroupsInWatch(selectedGroup).foldersInGroup(selectedFolder).folderPath
                 ' The model entry is removed before the list box item, and both use the list box
                 ' index.
                 watchGroup.GroupsInWatch(selectedGroup).foldersInGroup.RemoveAt(selectedFolder)
@@ -470,15 +462,6 @@ Public Class Form1
                 ' Here the list box item is removed before the model entry, the reverse of folder
                 ' removal. Both use the same index.
                 Dim selectedAddress As Integer = Me.listbxAddress.SelectedIndex
-
-                '-- Variables to control code behavior
-                Dim s1, s2, s3, s4 As String
-
-                '-- The following is only used for checking purposes.
-                s1 = selectedGroup.ToString
-                s2 = selectedAddress.ToString
-                s3 = watchGroup.GroupsInWatch.Count.ToString
-                s4 = watchGroup.GroupsInWatch(selectedGroup).emailAddresses.Count.ToString
 
                 '-- Continue on with the deletion
                 Me.listbxAddress.Items.RemoveAt(selectedAddress)
@@ -582,8 +565,6 @@ Public Class Form1
 
                 '-- Provide business logic to delete the group/job
                 Dim selectedGroup As Integer = Me.listbxGroups.SelectedIndex
-                Dim groupName As String
-                groupName = watchGroup.GroupsInWatch(selectedGroup).groupName
                 ' The model is changed first, then the list, both at selectedGroup, so list item i
                 ' stays GroupsInWatch(i).
                 watchGroup.GroupsInWatch.RemoveAt(selectedGroup)
@@ -618,8 +599,7 @@ Public Class Form1
         ' body from that file copy, so the body on file survives this save instead of being
         ' replaced by the copy loaded at startup. Jobs are matched by groupName, which
         ' btnAddGroup_Click keeps unique. Every call ends with a 150 ms sleep on the UI thread.
-        Dim refreshGroup As WatchGroupClass = New WatchGroupClass()
-        refreshGroup = WatchGroupClass.DeserializeGroups()
+        Dim refreshGroup As WatchGroupClass = WatchGroupClass.DeserializeGroups()
 
         '-- Save the body from file
         For Each item As FoldersGroupClass In watchGroup.GroupsInWatch
@@ -714,9 +694,6 @@ Public Class Form1
         ' Command 128 is sent only when the username is not the placeholder and the service is
         ' Running. When the service is stopped nothing is sent and no message is shown.
         Try
-            '-- Command that makes the service check its directories
-            Const checkDirectory = 128
-
             '-- Advise user that email settings are insufficient
             If isEmailSettingsDone() = False Then
                 MsgBox("Please check email settings for invalid values.")
@@ -729,8 +706,6 @@ Public Class Form1
                 Me.Cursor = Cursors.Default
                 ' RegisterChannel throws when the same port name is already registered, as on a
                 ' second click. The inner Catch swallows that, so the command below is still sent.
-                _ipcForm1CH = New IpcChannel()
-
                 ' Create a IDictionary object and set values.
                 Dim parms As IDictionary = New Hashtable()
                 parms.Add("authorizedGroup", "Everyone")
@@ -756,7 +731,8 @@ Public Class Form1
             Dim commandService As System.ServiceProcess.ServiceController = New System.ServiceProcess.ServiceController("WatchThis_WindowsService")
             '-- Trigger service status
             If commandService.Status = ServiceProcess.ServiceControllerStatus.Running Then
-                commandService.ExecuteCommand(checkDirectory)
+                '-- Command that makes the service check its directories
+                commandService.ExecuteCommand(commands.checkDirectory)
             End If
             '-- End service status
 
@@ -810,21 +786,17 @@ Public Class Form1
     Private Sub listbxGroups_MouseMove(sender As Object, e As System.EventArgs) Handles listbxGroups.MouseMove
         Try
             '-- Instantiate new point and get mouse cursor
-            Dim clientPoint As Point = New Point()
-            Dim screenPoint As Point = New Point()
-            screenPoint = MousePosition()
             '-- Translate point
-            clientPoint = listbxGroups.PointToClient(screenPoint)
+            Dim clientPoint As Point = listbxGroups.PointToClient(MousePosition())
 
             '-- Get index from point
-            Dim itemIndex As Integer
-            itemIndex = listbxGroups.IndexFromPoint(clientPoint)
+            Dim itemIndex As Integer = listbxGroups.IndexFromPoint(clientPoint)
 
             '-- Check if point on ListBox
             If itemIndex > -1 And oldValueGroups <> itemIndex Then
                 ttGroups.Active = False
                 ttGroups.Active = True
-                ttGroups.Show(listbxGroups.Items(itemIndex).ToString, DirectCast(listbxGroups, IWin32Window))
+                ttGroups.Show(listbxGroups.Items(itemIndex).ToString, listbxGroups)
             ElseIf itemIndex = -1 Then
                 ttGroups.Active = False
             End If
@@ -842,21 +814,17 @@ Public Class Form1
     Private Sub listbxFolders_MouseMove(sender As Object, e As System.EventArgs) Handles listbxFolders.MouseMove
         Try
             '-- Instantiate new point and get mouse cursor
-            Dim clientPoint As Point = New Point()
-            Dim screenPoint As Point = New Point()
-            screenPoint = MousePosition()
             '-- Translate point
-            clientPoint = listbxFolders.PointToClient(screenPoint)
+            Dim clientPoint As Point = listbxFolders.PointToClient(MousePosition())
 
             '-- Get index from point
-            Dim itemIndex As Integer
-            itemIndex = listbxFolders.IndexFromPoint(clientPoint)
+            Dim itemIndex As Integer = listbxFolders.IndexFromPoint(clientPoint)
 
             '-- Check if point on ListBox
             If itemIndex > -1 And itemIndex <> oldValueFolders Then
                 ttFolders.Active = False
                 ttFolders.Active = True
-                ttFolders.Show(listbxFolders.Items(itemIndex).ToString, DirectCast(listbxFolders, IWin32Window))
+                ttFolders.Show(listbxFolders.Items(itemIndex).ToString, listbxFolders)
             ElseIf itemIndex = -1 Then
                 ttFolders.Active = False
             End If
@@ -874,21 +842,17 @@ Public Class Form1
     Private Sub listbxAddress_MouseMove(sender As Object, e As System.EventArgs) Handles listbxAddress.MouseMove
         Try
             '-- Instantiate new point and get mouse cursor
-            Dim clientPoint As Point = New Point()
-            Dim screenPoint As Point = New Point()
-            screenPoint = MousePosition()
             '-- Translate point
-            clientPoint = listbxAddress.PointToClient(screenPoint)
+            Dim clientPoint As Point = listbxAddress.PointToClient(MousePosition())
 
             '-- Get index from point
-            Dim itemIndex As Integer
-            itemIndex = listbxAddress.IndexFromPoint(clientPoint)
+            Dim itemIndex As Integer = listbxAddress.IndexFromPoint(clientPoint)
 
             '-- Check if point on ListBox
             If itemIndex > -1 And oldValueAddress <> itemIndex Then
                 ttAddress.Active = False
                 ttAddress.Active = True
-                ttAddress.Show(listbxAddress.Items(itemIndex).ToString, DirectCast(listbxAddress, IWin32Window))
+                ttAddress.Show(listbxAddress.Items(itemIndex).ToString, listbxAddress)
             ElseIf itemIndex = -1 Then
                 ttAddress.Active = False
             End If
@@ -947,9 +911,8 @@ Public Class Form1
                         watchGroup.server = settingsForm.txtbxServer.Text
                         watchGroup.username = settingsForm.txtbxUser.Text
                         watchGroup.anonLogin = settingsForm.chkboxAnonLogin.Checked
-                        Dim portTemp As String = settingsForm.txtbxPort.Text
                         ' The dialog returns OK only for a port from 1 to 65535, so this parse succeeds.
-                        Integer.TryParse(portTemp, watchGroup.port)
+                        Integer.TryParse(settingsForm.txtbxPort.Text, watchGroup.port)
 
                         '-- Save data
                         saveGroups()
@@ -987,8 +950,7 @@ Public Class Form1
                     watchGroup.server = settingsForm.txtbxServer.Text
                     watchGroup.username = settingsForm.txtbxUser.Text
                     watchGroup.anonLogin = settingsForm.chkboxAnonLogin.Checked
-                    Dim portTemp As String = settingsForm.txtbxPort.Text
-                    Integer.TryParse(portTemp, watchGroup.port)
+                    Integer.TryParse(settingsForm.txtbxPort.Text, watchGroup.port)
 
                     '-- Save data
                     saveGroups()
@@ -1107,7 +1069,7 @@ Public Class Form1
             Dim selectedGroup As Integer = Me.listbxGroups.SelectedIndex
 
             If selectedGroup > -1 And Me.listbxGroups.Items.Count > 0 Then
-                watchGroup.GroupsInWatch(selectedGroup).enableJob = CType(chkboxJobEnabled.Checked, Boolean)
+                watchGroup.GroupsInWatch(selectedGroup).enableJob = chkboxJobEnabled.Checked
 
                 '-- Take care of checking if the checkbox is set to nothing
                 If Me.chkboxJobEnabled.CheckState = CheckState.Unchecked Then
@@ -1221,8 +1183,7 @@ Public Class Form1
                         watchGroup.server = settingsForm.txtbxServer.Text
                         watchGroup.username = settingsForm.txtbxUser.Text
                         watchGroup.anonLogin = settingsForm.chkboxAnonLogin.Checked
-                        Dim portTemp As String = settingsForm.txtbxPort.Text
-                        Integer.TryParse(portTemp, watchGroup.port)
+                        Integer.TryParse(settingsForm.txtbxPort.Text, watchGroup.port)
 
                         '-- Save data
                         saveGroups()
@@ -1260,8 +1221,7 @@ Public Class Form1
                     watchGroup.server = settingsForm.txtbxServer.Text
                     watchGroup.username = settingsForm.txtbxUser.Text
                     watchGroup.anonLogin = settingsForm.chkboxAnonLogin.Checked
-                    Dim portTemp As String = settingsForm.txtbxPort.Text
-                    Integer.TryParse(portTemp, watchGroup.port)
+                    Integer.TryParse(settingsForm.txtbxPort.Text, watchGroup.port)
 
                     '-- Save data
                     saveGroups()
@@ -1288,7 +1248,6 @@ Public Class Form1
             Me.Cursor = Cursors.WaitCursor
 
             Dim sc As System.ServiceProcess.ServiceController = New System.ServiceProcess.ServiceController("WatchThis_WindowsService")
-            Dim tickCount As Integer = System.Environment.TickCount
             Dim timeout As TimeSpan = TimeSpan.FromMilliseconds(2000) '-- Timeout at 2 sec
 
             '-- Check if current status is running
@@ -1330,7 +1289,6 @@ Public Class Form1
             Me.Cursor = Cursors.WaitCursor
 
             Dim sc As System.ServiceProcess.ServiceController = New System.ServiceProcess.ServiceController("WatchThis_WindowsService")
-            Dim tickCount As Integer = System.Environment.TickCount
             Dim timeout As TimeSpan = TimeSpan.FromMilliseconds(2000) '-- Timeout at 2 sec
 
             '-- Check if current status is stopped
@@ -1512,8 +1470,7 @@ Public Class Form1
                 watchGroup.server = emailSettingsW.txtbxServer.Text
                 watchGroup.username = emailSettingsW.txtbxUser.Text
                 watchGroup.anonLogin = emailSettingsW.chkboxAnonLogin.Checked
-                Dim portTemp1 As String = emailSettingsW.txtbxPort.Text
-                Integer.TryParse(portTemp1, watchGroup.port)
+                Integer.TryParse(emailSettingsW.txtbxPort.Text, watchGroup.port)
 
                 '-- Save data
                 saveGroups()
