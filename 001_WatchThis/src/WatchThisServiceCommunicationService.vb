@@ -55,9 +55,7 @@ Public Class WatchThisServiceCommunicationService
 
 
                 Dim timeNow As String = DateTime.Now.ToString
-                Dim g As Integer = watchGroup.GroupsInWatch.Count
-
-                If g > 0 Then
+                If watchGroup.GroupsInWatch.Count > 0 Then
                     Dim newPreview As New previewEmail(watchGroup.GroupsInWatch, timeNow)
                     Dim dResult As DialogResult = newPreview.ShowDialog()
                     newPreview.Dispose()

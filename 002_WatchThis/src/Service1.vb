@@ -247,7 +247,8 @@ Public Class Service1
         End Try
 
         ' GetDirectories is outside any Try. On the top folder an exception goes to the caller,
-        ' while deeper ones reach the catch at 226 if they are UnauthorizedAccessException.
+        ' while deeper ones reach the catch around the recursive call below if they are
+        ' UnauthorizedAccessException.
         For Each dirI In tempDirectoryInfo.GetDirectories() 'note that .getdirectories has ACLs set so it will only return the directories it has access to
             WriteToLogFile("in recursive job info, processing new sub directory " & dirI.FullName)
 
@@ -278,7 +279,7 @@ Public Class Service1
 
             ' Settings are reloaded from disk on every check so edits from the desktop program
             ' take effect. This also replaces the in-memory timeLastRun and body, so changes to
-            ' them survive only through saveGroups at 279.
+            ' them survive only through the saveGroups after each send.
             watchGroup = WatchGroupClass.DeserializeGroups
 
             '-------------------------------------------
@@ -293,13 +294,11 @@ Public Class Service1
                         'not checking time intervals yet they were clearing the folder and email body.
                         'We only want to clear folders and email body if we send the email.
 
-                        Dim NextTimeSendEmail As DateTime = fg.timeLastRun
-
                         ' The next due time is timeLastRun plus timerInterval minutes. With a last
                         ' run at 10:00 UTC and an interval of 30, the job qualifies on the first
                         ' tick after 10:30. An interval of 0 makes it run on every one-minute
                         ' tick.
-                        NextTimeSendEmail = NextTimeSendEmail.AddMinutes(CDbl(fg.timerInterval))
+                        Dim NextTimeSendEmail As DateTime = fg.timeLastRun.AddMinutes(fg.timerInterval)
 
                         If NextTimeSendEmail < dtNow Then
                             ' This is set before the check and send, so a job whose send fails is
@@ -311,8 +310,7 @@ Public Class Service1
                             WriteToLogFile("check and send 4 :" & fg.groupName.ToString)
 
 
-                            Dim errorcode As Integer = 0
-                            errorcode = sendEmail(fg.groupName)
+                            Dim errorcode As Integer = sendEmail(fg.groupName)
 
                             WriteToLogFile("check and send 5 :" & fg.groupName.ToString)
                             ' The body is cleared whatever code came back. The message already
@@ -437,9 +435,6 @@ Public Class Service1
 
         Dim mailMessage As System.Net.Mail.MailMessage = CType(e.UserState, System.Net.Mail.MailMessage)
 
-        'Get the Subject line from the mail message
-        Dim subject As String = mailMessage.Subject
-
         'Determine if an error occurred during transmission
         If e.Cancelled Then
             'Message (send) was cancelled
@@ -479,7 +474,6 @@ Public Class Service1
             WriteToLogFile("sendEmail 1")
 
 
-            Dim isEmailExists As Boolean = True
             Dim noEmail As Boolean = False
             Dim noFoldersRecorded As Boolean = False
             Dim subject As String
@@ -519,7 +513,6 @@ Public Class Service1
                                 For Each em As EmailClass In fg.emailAddresses
                                     message.To.Add(em.email)
                                     emailAddressListIsEmpty = False
-                                    isEmailExists = False
 
                                 Next
                                 WriteToLogFile("sendEmail 4")
@@ -566,7 +559,6 @@ Public Class Service1
                                     message.Body = String.Empty
 
                                     Dim smtp As New System.Net.Mail.SmtpClient
-                                    Dim msgObj As Object = message
                                     If watchGroup.anonLogin Then
                                         ' In anonymous mode no credentials are sent.
                                         smtp.UseDefaultCredentials = False
@@ -582,7 +574,7 @@ Public Class Service1
                                     ' Each message gets its own SmtpClient, because one client
                                     ' cannot start a second SendAsync while busy.
                                     AddHandler smtp.SendCompleted, AddressOf SmtpClient_OnCompleted
-                                    smtp.SendAsync(message, msgObj)
+                                    smtp.SendAsync(message, message)
                                     isMailSent = True
 
 
@@ -653,7 +645,6 @@ Public Class Service1
         'return -2 - Exception e
 
         Try
-            Dim isEmailExists As Boolean = True
             Dim noEmail As Boolean = False
             Dim noFoldersRecorded As Boolean = False
             Dim subject As String
@@ -693,7 +684,6 @@ Public Class Service1
                                     ' the loop stops, so later groups get no mail in this pass.
                                     message.To.Add(em.email)
                                     emailAddressListIsEmpty = False
-                                    isEmailExists = False
 
                                 Next
 
@@ -732,7 +722,6 @@ Public Class Service1
                                     message.Body = String.Empty
 
                                     Dim smtp As New System.Net.Mail.SmtpClient
-                                    Dim msgObj As Object = message
                                     If watchGroup.anonLogin Then
                                         smtp.UseDefaultCredentials = False
                                     Else
@@ -743,7 +732,7 @@ Public Class Service1
                                     smtp.Port = watchGroup.port
 
                                     AddHandler smtp.SendCompleted, AddressOf SmtpClient_OnCompleted
-                                    smtp.SendAsync(message, msgObj)
+                                    smtp.SendAsync(message, message)
                                     isMailSent = True
 
                                 End If 'end of email address list is empty
@@ -803,11 +792,8 @@ Public Class Service1
         Dim textforemail As String = String.Empty
         Try
 
-            Dim subject As String = System.DateTime.Now.ToString
-
-            Dim tempJobDirectoryandFileInfoClass As New JobDirectoryandFileInfoClass 'hold the object for previous state
+            Dim prevJobDirectoryandFileInfoClass As New JobDirectoryandFileInfoClass 'hold the object for previous state
             Dim newJobDirectoryandFileInfoClass As New JobDirectoryandFileInfoClass 'hold the object for current state
-            Dim now As String = System.DateTime.Now.ToString()
 
 
             WriteToLogFile("CheckDirectoryInfo inspecting group: " + groupname.ToString)
@@ -826,8 +812,8 @@ Public Class Service1
             For Each jobDirectoryInfo In jobAllInfoList
 
                 If jobDirectoryInfo.groupName = groupname Then
-                    'immediately copy the jobDirectoryInfo to tempjobDirectoryandFileInfoClass since we will update it much later.
-                    tempJobDirectoryandFileInfoClass.copyJobDirectoryAndFileInfoClass(jobDirectoryInfo)
+                    'immediately copy the jobDirectoryInfo to prevJobDirectoryandFileInfoClass since we will update it much later.
+                    prevJobDirectoryandFileInfoClass.copyJobDirectoryAndFileInfoClass(jobDirectoryInfo)
 
                     Exit For
                 End If
@@ -863,26 +849,24 @@ Public Class Service1
                 ' Only folders present in both the previous and the current state are compared. A
                 ' folder added to or removed from the group since the last pass adds no lines to
                 ' the report.
-                If tempJobDirectoryandFileInfoClass.DirectoryInfoClassList.Contains(newJobObj, New MyDirectoryInfoClassComparer) = True Then ' the object is part of the set , find for modofied and added
+                If prevJobDirectoryandFileInfoClass.DirectoryInfoClassList.Contains(newJobObj, New MyDirectoryInfoClassComparer) = True Then ' the object is part of the set , find for modofied and added
 
                     'get the list of the previous state of the directoryinfo object
                     Dim objName As String = newJobObj.MyDirectoryInfo.FullName
-                    Dim desiredMatch As Integer = -999
-
                     'get the index of the desired previous state of the directory. Once we get this, there is a need for the currentassociated with this
-                    desiredMatch = tempJobDirectoryandFileInfoClass.DirectoryInfoClassList.FindIndex(Function(dir As MyDirectoryInfoClass) dir.MyDirectoryInfo.FullName.Equals(objName, StringComparison.Ordinal))
+                    Dim desiredMatch As Integer = prevJobDirectoryandFileInfoClass.DirectoryInfoClassList.FindIndex(Function(dir As MyDirectoryInfoClass) dir.MyDirectoryInfo.FullName.Equals(objName, StringComparison.Ordinal))
 
 
-                    Dim prevStateofDirCompare As MyDirectoryInfoClass = tempJobDirectoryandFileInfoClass.DirectoryInfoClassList(desiredMatch)
+                    Dim prevStateofDirCompare As MyDirectoryInfoClass = prevJobDirectoryandFileInfoClass.DirectoryInfoClassList(desiredMatch)
 
 
 
                     ' Except is a set difference under FileInfoComparer and is deferred, so the
                     ' Count in the log and the loop each run the comparison.
-                    Dim addedItems1 = newJobObj.FileInfoList.Except(prevStateofDirCompare.FileInfoList, New FileInfoComparer)
-                    WriteToLogFile("NUMBER OF NEW ITEMS " & addedItems1.Count)
+                    Dim addedItems = newJobObj.FileInfoList.Except(prevStateofDirCompare.FileInfoList, New FileInfoComparer)
+                    WriteToLogFile("NUMBER OF NEW ITEMS " & addedItems.Count)
 
-                    For Each newFileInfo In addedItems1
+                    For Each newFileInfo In addedItems
                         Dim location As String = ">> " & newFileInfo.FullName & ":" & Environment.NewLine
 
                         ' Builds a path relative to the watched folder, prefixed by the folder's
@@ -905,11 +889,11 @@ Public Class Service1
 
                     Next
 
-                    Dim deletedItems1 = prevStateofDirCompare.FileInfoList.Except(newJobObj.FileInfoList, New FileInfoComparer)
-                    WriteToLogFile("NUMBER OF NEW ITEMS " & deletedItems1.Count)
+                    Dim deletedItems = prevStateofDirCompare.FileInfoList.Except(newJobObj.FileInfoList, New FileInfoComparer)
+                    WriteToLogFile("NUMBER OF NEW ITEMS " & deletedItems.Count)
 
-                    For Each newFileInfo In deletedItems1
-                        Dim location As String = ">> " & newFileInfo.FullName & ":" & Environment.NewLine
+                    For Each deletedFileInfo In deletedItems
+                        Dim location As String = ">> " & deletedFileInfo.FullName & ":" & Environment.NewLine
 
                         location = newJobObj.MyDirectoryInfo.Name & location
                         ' Same relative form as for added files. The folder path removed is the
@@ -1008,9 +992,7 @@ Public Class Service1
             If isEmailSettingsDone() Then
 
 
-                Dim send As Integer = sendEmail()
-
-                Return send
+                Return sendEmail()
 
             End If
 
@@ -1029,18 +1011,13 @@ Public Class Service1
             CheckNowCheckDirectory()
             saveGroups()
 
-            channel = New System.Runtime.Remoting.Channels.Ipc.IpcChannel()
-
             ' Registering a second channel with the same default name in the process throws, so
             ' the channel is always unregistered in Finally.
             System.Runtime.Remoting.Channels.ChannelServices.RegisterChannel(channel, False)
-            Dim check As Boolean = False
-
-            Dim interfaceInst As WatchThisSharedInterface.CommunicationService
-            interfaceInst = CType(System.Activator.GetObject(GetType(WatchThisSharedInterface.CommunicationService), "ipc://WatchThisForm1Channel/WatchThisForm1RemoteObj"), WatchThisSharedInterface.CommunicationService)
+            Dim interfaceInst As WatchThisSharedInterface.CommunicationService = CType(System.Activator.GetObject(GetType(WatchThisSharedInterface.CommunicationService), "ipc://WatchThisForm1Channel/WatchThisForm1RemoteObj"), WatchThisSharedInterface.CommunicationService)
             ' This blocks until the desktop program answers. If it is not listening, the call
             ' throws and the catch below skips the whole send.
-            check = interfaceInst.previewEmails()
+            Dim check As Boolean = interfaceInst.previewEmails()
 
             ' watchGroup is not reloaded on this path, so seePreview is as of the last load, at
             ' start-up or by a timer check.
