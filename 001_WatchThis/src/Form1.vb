@@ -1098,7 +1098,8 @@ Public Class Form1
             Dim balloon As New notificationBalloon
             balloon.AutoCloseDelay = 3
             balloon.Show("WatchThis is still running in the background.")
-        Else
+        ElseIf Me.Visible Then
+            ' Mono reports a hidden window as Normal; a late resize of the hidden window must not bring its taskbar button back.
             Me.ShowInTaskbar = True
         End If
 
