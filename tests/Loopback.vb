@@ -36,7 +36,7 @@ Public Class SmtpServer
                 Dim client As TcpClient = listener.AcceptTcpClient()
                 Threading.ThreadPool.QueueUserWorkItem(Sub() Talk(client))
             Loop
-        Catch ex As Exception When TypeOf ex Is SocketException OrElse TypeOf ex Is ObjectDisposedException
+        Catch ex As Exception When TypeOf ex Is SocketException OrElse TypeOf ex Is InvalidOperationException
         End Try
     End Sub
 
@@ -115,7 +115,7 @@ Public Class VersionProxy
                                                           client.GetStream.Write(answer, 0, answer.Length)
                                                       End Using
                                                   Loop
-                                              Catch ex As Exception When TypeOf ex Is SocketException OrElse TypeOf ex Is ObjectDisposedException
+                                              Catch ex As Exception When TypeOf ex Is SocketException OrElse TypeOf ex Is InvalidOperationException
                                               End Try
                                           End Sub) With {.IsBackground = True}
         serve.Start()
