@@ -728,6 +728,7 @@ Public Class Form1
 
             Catch ex As Exception
             End Try
+            WatchThisServiceCommunicationService.window = Me
             Dim commandService As System.ServiceProcess.ServiceController = New System.ServiceProcess.ServiceController("WatchThis_WindowsService")
             '-- Trigger service status
             If commandService.Status = ServiceProcess.ServiceControllerStatus.Running Then

@@ -10,12 +10,18 @@ Public Class WatchThisServiceCommunicationService
     Inherits MarshalByRefObject
     Implements CommunicationService
     Dim watchGroup As New WatchGroupClass
+    ''' <summary>
+    ''' The window whose thread shows this object's dialogs, set by Form1 before it asks the service
+    ''' for a check: remoting calls arrive on their own thread, and Mono's forms crash when two threads draw.
+    ''' </summary>
+    Public Shared window As Control
 
     ''' <summary>
     ''' Shows one system-modal message for each known code and always returns 0. Codes not listed
     ''' show nothing.
     ''' </summary>
     Public Function sendErrorCode(ByVal errorcode As Integer) As Integer Implements WatchThisSharedInterface.CommunicationService.sendErrorCode
+        If window.InvokeRequired Then Return CInt(window.Invoke(New Func(Of Integer, Integer)(AddressOf sendErrorCode), errorcode))
 
         Select Case errorcode
 
@@ -46,6 +52,7 @@ Public Class WatchThisServiceCommunicationService
     ''' OK. Disabled, empty, cancelled or failing all return False.
     ''' </summary>
     Public Function previewEmails() As Boolean Implements WatchThisSharedInterface.CommunicationService.previewEmails
+        If window.InvokeRequired Then Return CBool(window.Invoke(New Func(Of Boolean)(AddressOf previewEmails)))
 
         Try
             ' Groups are reloaded on every call rather than reusing the field's earlier contents.
